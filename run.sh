@@ -1,0 +1,66 @@
+#!/usr/bin/env bash
+# ./run.sh start  builds and starts the site on this machine: MariaDB (schema when absent), the SQL
+#                 Server stand-in, fastcgi-mono-server4 and nginx.
+# ./run.sh test   the same on a fresh copy of the sample database, then runs the tests.
+set -euo pipefail
+cd "$(dirname "$0")"
+ROOT=$PWD
+RUN=/tmp/hicpit
+SITE_PORT=${SITE_PORT:-8080}
+mkdir -p "$RUN"
+export MONO_IOMAP=all
+
+dotnet build 002_HICPIT2/src/HICPIT2.vbproj -v q -nologo
+dotnet build 001_HICPITWebFormscs/src/HICPIT.WebForms_cs.csproj -v q -nologo
+dotnet build stubs/SqlServer/SqlServer.csproj -v q -nologo -o "$RUN/sqlserver"
+
+stop() { [ -f "$RUN/$1.pid" ] && kill "$(cat "$RUN/$1.pid")" 2>/dev/null; rm -f "$RUN/$1.pid"; }
+
+if ! mysqladmin ping >/dev/null 2>&1; then
+  (mysqld_safe >"$RUN/mariadb.log" 2>&1 &)
+  for _ in $(seq 60); do mysqladmin ping >/dev/null 2>&1 && break; sleep 1; done
+fi
+if [ "${1:-start}" = test ]; then mysql -e "DROP DATABASE IF EXISTS HICPIT"; fi
+if ! mysql -e "USE HICPIT" 2>/dev/null; then mysql < db/schema.sql; fi
+
+stop sqlserver
+dotnet "$RUN/sqlserver/SqlServer.dll" 14330 "Server=127.0.0.1;Database=HICPIT;User ID=hicpit;Password=hicpit" >"$RUN/sqlserver.log" 2>&1 &
+echo $! > "$RUN/sqlserver.pid"
+
+stop fastcgi
+fastcgi-mono-server4 /applications=/:"$ROOT/site/" /socket=tcp:127.0.0.1:9000 >"$RUN/fastcgi.log" 2>&1 &
+echo $! > "$RUN/fastcgi.pid"
+
+cat > "$RUN/nginx.conf" <<EOF
+pid $RUN/nginx.pid;
+error_log $RUN/nginx.log;
+events {}
+http {
+  access_log off;
+  server {
+    listen 127.0.0.1:$SITE_PORT;
+    root $ROOT/site;
+    location / {
+      include /etc/nginx/fastcgi_params;
+      fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
+      fastcgi_param PATH_INFO "";
+      fastcgi_pass 127.0.0.1:9000;
+    }
+  }
+}
+EOF
+[ -f "$RUN/nginx.pid" ] && nginx -c "$RUN/nginx.conf" -s stop 2>/dev/null || true
+nginx -c "$RUN/nginx.conf"
+
+BASE=http://127.0.0.1:$SITE_PORT/WebForms
+for _ in $(seq 120); do curl -sf -o /dev/null "$BASE/SurveyInfo.aspx" && break; sleep 1; done
+echo "Survey:        $BASE/Survey.aspx?Request=0C9F3E2A-6B1D-4F7E-9A55-3D2C1B0A9E87"
+echo "Preview:       $BASE/Survey.aspx?Request=B5FA94FA-D82A-4763-9B8B-936EC778094F"
+echo "Notice:        $BASE/SurveyInfo.aspx"
+echo "Program units: $BASE/ProgramUnits.aspx"
+
+if [ "${1:-start}" = test ]; then
+  export SITE_URL=$BASE
+  dotnet test tests/Survey.Tests/Survey.Tests.vbproj
+  dotnet test tests/ProgramUnits.Tests/ProgramUnits.Tests.csproj
+fi
