@@ -61,6 +61,5 @@ echo "Program units: $BASE/ProgramUnits.aspx"
 
 if [ "${1:-start}" = test ]; then
   export SITE_URL=$BASE
-  dotnet test tests/Survey.Tests/Survey.Tests.vbproj
-  dotnet test tests/ProgramUnits.Tests/ProgramUnits.Tests.csproj
+  for project in tests/*.Tests/*.Tests.*proj; do dotnet test "$project"; done
 fi

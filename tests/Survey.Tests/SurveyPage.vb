@@ -1,0 +1,43 @@
+Imports SiteClient
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+'Steps through Survey.aspx as a user does.
+Public Class SurveyPage
+    Public Const SampleRequest As String = "0C9F3E2A-6B1D-4F7E-9A55-3D2C1B0A9E87"
+    Public Const PreviewRequest As String = "B5FA94FA-D82A-4763-9B8B-936EC778094F"
+    Public ReadOnly Browser As New Browser()
+
+    Public Sub New(Optional request As String = SampleRequest)
+        Browser.Get("Survey.aspx?Request=" & request)
+    End Sub
+
+    'Sets SiteMode in the site's Web.config for the check; the site restarts and new sessions take it.
+    Public Shared Sub WithSiteMode(mode As String, check As Action)
+        Dim dir = AppContext.BaseDirectory
+        Do Until IO.File.Exists(IO.Path.Combine(dir, "site", "Web.config"))
+            dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
+        Loop
+        Dim config = IO.Path.Combine(dir, "site", "Web.config")
+        Dim original = IO.File.ReadAllText(config)
+        Try
+            SetMode(config, original.Replace("key=""SiteMode"" value=""0""", "key=""SiteMode"" value=""" & mode & """"), mode)
+            check()
+        Finally
+            SetMode(config, original, "0")
+        End Try
+    End Sub
+
+    Private Shared Sub SetMode(config As String, text As String, mode As String)
+        IO.File.WriteAllText(config, text)
+        Dim expected = {"not valid", "currently closed", "will be available", "</h2>"}(CInt(mode))
+        For i = 1 To 60
+            Threading.Thread.Sleep(1000)
+            Try
+                If New Browser().Get("SurveyInfo.aspx").Contains(If(mode = "3", "<h2></h2>", expected)) Then Return
+            Catch ex As Net.Http.HttpRequestException
+            End Try
+        Next
+    End Sub
+End Class
