@@ -107,8 +107,10 @@
           <InsertParameters>
             <asp:ControlParameter Name="AgencyID" ControlID="hf_AgencyID" PropertyName="Value" />
             <asp:Parameter Name="ProgramName" Type="String" Size="200" Direction="InputOutput" />
-            <asp:Parameter Name="ProgramID" Type="Int32" Direction="Output" />
+            <asp:Parameter Name="InventoryGroupID" Type="Int32" />
+            <asp:Parameter Name="ProgramID" Type="Int32" Direction="Output" DefaultValue="0" />
           </InsertParameters>
+          <UpdateParameters><asp:Parameter Name="InventoryGroupID" Type="Int32" /></UpdateParameters>
         </asp:SqlDataSource>
         <asp:FormView ID="fv_Program" runat="server" DataSourceID="sql_Program" DataKeyNames="ProgramID">
           <ItemTemplate>

@@ -13,6 +13,28 @@ Public Class SurveyPage
         Browser.Get("Survey.aspx?Request=" & request)
     End Sub
 
+    Public Sub PickProgram(programID As String)
+        Browser.Post("wz_Survey$ddl_Program", True, ("wz_Survey$ddl_Program", programID))
+    End Sub
+
+    Public Sub CreateProgram(name As String, address As String, typeID As String)
+        Browser.Post("wz_Survey$fv_Program$btn_Create", False, ("wz_Survey$fv_Program$txt_ProgramName", name),
+                     ("wz_Survey$fv_Program$txt_Address", address), ("wz_Survey$fv_Program$ddl_ProgramType", typeID))
+    End Sub
+
+    'Clicks the wizard's Next (or Previous) button, with the fields a user filled in.
+    Public Sub Move(buttonEnd As String, ParamArray changes() As (String, String))
+        Browser.Post(Browser.Name(buttonEnd), False, changes)
+    End Sub
+
+    Public Sub NextStep(ParamArray changes() As (String, String))
+        Move("NextButton", changes)
+    End Sub
+
+    Public Shared Function NewProgramID(name As String) As String
+        Return Db.Scalar("SELECT ProgramID FROM Program WHERE ProgramName = '" & name & "'")
+    End Function
+
     'Sets SiteMode in the site's Web.config for the check; the site restarts and new sessions take it.
     Public Shared Sub WithSiteMode(mode As String, check As Action)
         Dim dir = AppContext.BaseDirectory
