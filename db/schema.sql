@@ -2,8 +2,6 @@
 -- small sample. Procedure parameters carry the names the pages send.
 CREATE DATABASE IF NOT EXISTS HICPIT;
 USE HICPIT;
--- Like SQL Server, an empty string given for a number is taken as 0.
-SET sql_mode = 'NO_ENGINE_SUBSTITUTION';
 
 CREATE TABLE Agency (AgencyID INT PRIMARY KEY, AgencyName VARCHAR(200) NOT NULL);
 CREATE TABLE SurveyRequest (RequestID CHAR(36) PRIMARY KEY, AgencyID INT NOT NULL);

@@ -164,6 +164,8 @@ class TdsSession(TcpClient client, string mysql)
         {
             using var conn = new MySqlConnection(mysql);
             conn.Open();
+            // SQL Server takes an empty string given for a number as 0; MariaDB does so when not strict.
+            new MySqlCommand("SET SESSION sql_mode = 'NO_ENGINE_SUBSTITUTION'", conn).ExecuteNonQuery();
             using var cmd = new MySqlCommand(proc, conn) { CommandType = System.Data.CommandType.StoredProcedure };
             for (int i = 0; i < names.Count; i++)
                 cmd.Parameters.Add(new MySqlParameter(names[i], values[i] ?? DBNull.Value)

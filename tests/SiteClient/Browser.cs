@@ -40,10 +40,10 @@ public class Browser
         return Load(http.PostAsync(new Uri(page, action), new FormUrlEncodedContent(fields)));
     }
 
-    /// <summary>The text of the element with this id, tags removed.</summary>
+    /// <summary>The text of the element with this id (in any naming container), tags removed.</summary>
     public string Text(string id)
     {
-        var m = Regex.Match(Html, $@"<(\w+)[^>]*\bid=""{id}""[^>]*>(.*?)</\1>", RegexOptions.Singleline);
+        var m = Regex.Match(Html, $@"<(\w+)[^>]*\bid=""(?:[^""]*_)?{id}""[^>]*>(.*?)</\1>", RegexOptions.Singleline);
         return m.Success ? WebUtility.HtmlDecode(Regex.Replace(m.Groups[2].Value, "<[^>]*>", "")).Trim() : null;
     }
 

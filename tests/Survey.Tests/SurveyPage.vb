@@ -31,8 +31,43 @@ Public Class SurveyPage
         Move("NextButton", changes)
     End Sub
 
+    'Opens a program and moves through the start and respondent steps to step 2 (A.1).
+    Public Shared Function AtStep2(name As String, typeID As String) As SurveyPage
+        Dim page As New SurveyPage()
+        page.CreateProgram(name, "1 Count Street", typeID)
+        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.NextStep()
+        Return page
+    End Function
+
+    'Answers No on each step from 2 (A.1) to 8 (D) and moves on.
+    Public Sub NoCountsThroughStep8()
+        For i = 2 To 8
+            Answer(False)
+            NextStep()
+        Next
+    End Sub
+
+    'Answers the step's Yes/No question.
+    Public Sub Answer(yes As Boolean)
+        Browser.Post("rbl_PopGroupDataYN_" & If(yes, "0", "1"), True, ("rbl_PopGroupDataYN", If(yes, "1", "0")))
+    End Sub
+
+    'The count fields of fv_SurveyGroupCounts, by the end of their names.
+    Public Function Counts(ParamArray pairs() As String) As (String, String)()
+        Return Enumerable.Range(0, pairs.Length \ 2).Select(Function(i) (Browser.Name("$" & pairs(2 * i)), pairs(2 * i + 1))).ToArray()
+    End Function
+
+    'Counts that add up: 2 households of 5 persons.
+    Public Function FiveCounted() As (String, String)()
+        Return Counts("txt_Households", "2", "txt_TotalPersons", "5", "txt_TotSpecialPop", "5", "txt_Under18", "2", "txt_Age18to24", "1",
+                      "txt_Over24", "2", "txt_ParentingYouthChildren", "0", "txt_Female", "3", "txt_Male", "2", "txt_Transgender", "0",
+                      "txt_NonHispanic", "4", "txt_Hispanic", "1", "txt_White", "3", "txt_Black", "2", "txt_Asian", "0",
+                      "txt_AmericanIndian", "0", "txt_PacificIslander", "0", "txt_MultipleRaces", "0")
+    End Function
+
     Public Shared Function NewProgramID(name As String) As String
-        Return Db.Scalar("SELECT ProgramID FROM Program WHERE ProgramName = '" & name & "'")
+        Return Db.Scalar("SELECT MAX(ProgramID) FROM Program WHERE ProgramName = '" & name & "'")
     End Function
 
     'Sets SiteMode in the site's Web.config for the check; the site restarts and new sessions take it.
