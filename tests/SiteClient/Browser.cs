@@ -40,6 +40,14 @@ public class Browser
         return Load(http.PostAsync(new Uri(page, action), new FormUrlEncodedContent(fields)));
     }
 
+    /// <summary>Clicks the link with this text (the <paramref name="index"/>th of them), posting
+    /// what its __doPostBack script posts.</summary>
+    public string ClickLink(string text, int index = 0, params (string Name, string Value)[] changes)
+    {
+        var m = Regex.Matches(Html, $@"__doPostBack\(&#39;([^&]*)&#39;,&#39;([^&]*)&#39;\)"">{text}</a>")[index];
+        return Post(m.Groups[1].Value, true, changes.Append(("__EVENTARGUMENT", m.Groups[2].Value)).ToArray());
+    }
+
     /// <summary>The text of the element with this id (in any naming container), tags removed.</summary>
     public string Text(string id)
     {
