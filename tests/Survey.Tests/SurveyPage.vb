@@ -40,9 +40,9 @@ Public Class SurveyPage
         Return page
     End Function
 
-    'Answers No on each step from 2 (A.1) to 8 (D) and moves on.
-    Public Sub NoCountsThroughStep8()
-        For i = 2 To 8
+    'Answers No on this many count steps, moving on from each.
+    Public Sub AnswerNo(steps As Integer)
+        For i = 1 To steps
             Answer(False)
             NextStep()
         Next
