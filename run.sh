@@ -14,7 +14,13 @@ dotnet build 002_HICPIT2/src/HICPIT2.vbproj -v q -nologo
 dotnet build 001_HICPITWebFormscs/src/HICPIT.WebForms_cs.csproj -v q -nologo
 dotnet build stubs/SqlServer/SqlServer.csproj -v q -nologo -o "$RUN/sqlserver"
 
-stop() { [ -f "$RUN/$1.pid" ] && kill "$(cat "$RUN/$1.pid")" 2>/dev/null; rm -f "$RUN/$1.pid"; }
+# Ends a server this script started before, and waits until its port is free.
+stop() {
+  [ -f "$RUN/$1.pid" ] || return 0
+  local pid; pid=$(cat "$RUN/$1.pid"); rm -f "$RUN/$1.pid"
+  kill "$pid" 2>/dev/null || return 0
+  while kill -0 "$pid" 2>/dev/null; do sleep 0.2; done
+}
 
 if ! mysqladmin ping >/dev/null 2>&1; then
   (mysqld_safe >"$RUN/mariadb.log" 2>&1 &)
@@ -54,6 +60,7 @@ nginx -c "$RUN/nginx.conf"
 
 BASE=http://127.0.0.1:$SITE_PORT/WebForms
 for _ in $(seq 120); do curl -sf -o /dev/null "$BASE/SurveyInfo.aspx" && break; sleep 1; done
+curl -sf -o /dev/null "$BASE/SurveyInfo.aspx" || { echo "The site did not start: see $RUN/*.log" >&2; exit 1; }
 echo "Survey:        $BASE/Survey.aspx?Request=0C9F3E2A-6B1D-4F7E-9A55-3D2C1B0A9E87"
 echo "Preview:       $BASE/Survey.aspx?Request=B5FA94FA-D82A-4763-9B8B-936EC778094F"
 echo "Notice:        $BASE/SurveyInfo.aspx"
