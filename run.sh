@@ -8,7 +8,6 @@ ROOT=$PWD
 RUN=/tmp/hicpit
 SITE_PORT=${SITE_PORT:-8080}
 mkdir -p "$RUN"
-export MONO_IOMAP=all
 
 dotnet build 002_HICPIT2/src/HICPIT2.vbproj -v q -nologo
 dotnet build 001_HICPITWebFormscs/src/HICPIT.WebForms_cs.csproj -v q -nologo
