@@ -81,6 +81,6 @@ Public Class CountStepTests
         Assert.Equal("", page.Browser.Text("lbl_ProgramName"))
         Assert.Equal("", page.Browser.Value("hf_ProgramID"))
         Assert.NotNull(page.Browser.Value("txt_ProgramName"))
-        Assert.Contains("disabled", Text.RegularExpressions.Regex.Match(page.Browser.Html, "<input[^>]*btnNext[^>]*>").Value)
+        Assert.Contains("disabled", page.NextButtonTag())
     End Sub
 End Class

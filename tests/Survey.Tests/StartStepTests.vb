@@ -10,7 +10,7 @@ Public Class StartStepTests
         Assert.Equal("Sample Family Residence", b.Text("lbl_ProgramName"))
         Assert.Contains("1 Sample Street", b.Html)
         Assert.NotNull(b.Value("btn_Edit"))
-        Assert.DoesNotContain("disabled", Text.RegularExpressions.Regex.Match(b.Html, "<input[^>]*btnNext[^>]*>").Value)
+        Assert.DoesNotContain("disabled", page.NextButtonTag())
     End Sub
 End Class
 
@@ -21,7 +21,7 @@ Public Class ProgramTests
         page.CreateProgram("S4 Created Shelter", "4 Created Street", "2")
         Assert.Equal("S4 Created Shelter", page.Browser.Text("lbl_ProgramName"))
         Assert.Contains("4 Created Street", page.Browser.Html)
-        Assert.DoesNotContain("disabled", Text.RegularExpressions.Regex.Match(page.Browser.Html, "<input[^>]*btnNext[^>]*>").Value)
+        Assert.DoesNotContain("disabled", page.NextButtonTag())
         Assert.Contains(">S4 Created Shelter</option>", New SurveyPage().Browser.Html)
     End Sub
 
@@ -40,17 +40,17 @@ Public Class ProgramTests
     <Fact>
     Public Sub S6_LeavingTheStartStepNeedsAProgramWithATypeAndMakesCountRowsOnce()
         Dim page As New SurveyPage()
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         Assert.Equal("You must select or add a program", page.Browser.Text("lbl_ValidationMsg"))
         page.CreateProgram("S6 Untyped Shelter", "6 Street", "")
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         Assert.StartsWith("You must select Program Type.", page.Browser.Text("lbl_ValidationMsg"))
         page.Browser.Post("wz_Survey$fv_Program$btn_Edit")
         page.Browser.Post("wz_Survey$fv_Program$btn_Save", False, ("wz_Survey$fv_Program$ddl_ProgramType", "2"))
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         Assert.Equal("Respondent Name and Phone Number", page.Browser.Text("lbl_GroupCountQuestionTitle"))
         page.Move("PreviousButton")
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         Dim id = SurveyPage.NewProgramID("S6 Untyped Shelter")
         Assert.Equal("7", Db.Scalar("SELECT COUNT(*) FROM ProgramPitCounts WHERE ProgramID = " & id))
         Assert.Equal("1", Db.Scalar("SELECT COUNT(*) FROM ProgramSubPop WHERE ProgramID = " & id))
@@ -60,12 +60,12 @@ Public Class ProgramTests
     Public Sub S7_RespondentIsSavedOnNextAndShownAgain()
         Dim page As New SurveyPage()
         page.PickProgram("1")
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         page.NextStep((page.Browser.Name("txt_RespondentName"), "Pat Respondent"), (page.Browser.Name("txt_RespondentPhone"), "212-555-0199"))
         Assert.Equal("Pat Respondent" & vbTab & "212-555-0199", Db.Scalar("SELECT RespondentName, RespondentPhone FROM Program WHERE ProgramID = 1"))
         page = New SurveyPage()
         page.PickProgram("1")
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         Assert.Equal("Pat Respondent", page.Browser.Value("txt_RespondentName"))
     End Sub
 End Class

@@ -22,6 +22,16 @@ Public Class SurveyPage
                      ("wz_Survey$fv_Program$txt_Address", address), ("wz_Survey$fv_Program$ddl_ProgramType", typeID))
     End Sub
 
+    'Clicks Next on the start step.
+    Public Sub StartNext()
+        Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+    End Sub
+
+    'The start step's Next button as rendered.
+    Public Function NextButtonTag() As String
+        Return Text.RegularExpressions.Regex.Match(Browser.Html, "<input[^>]*btnNext[^>]*>").Value
+    End Function
+
     'Clicks the wizard's Next (or Previous) button, with the fields a user filled in.
     Public Sub Move(buttonEnd As String, ParamArray changes() As (String, String))
         Browser.Post(Browser.Name(buttonEnd), False, changes)
@@ -35,7 +45,7 @@ Public Class SurveyPage
     Public Shared Function AtStep2(name As String, typeID As String) As SurveyPage
         Dim page As New SurveyPage()
         page.CreateProgram(name, "1 Count Street", typeID)
-        page.Browser.Post("wz_Survey$StartNavigationTemplateContainerID$btnNext")
+        page.StartNext()
         page.NextStep()
         Return page
     End Function
