@@ -36,18 +36,20 @@ Public Class Survey
                 sc1.Parameters.AddWithValue("@RequestID", sHICRequestORLoginID)
                 'Open connection and execute Command
                 sc1.Connection = oConnection
-                sc1.Connection.Open()
-                Dim oDataReader As SqlClient.SqlDataReader
-                oDataReader = sc1.ExecuteReader()
+                Using oConnection
+                    sc1.Connection.Open()
+                    Dim oDataReader As SqlClient.SqlDataReader
+                    oDataReader = sc1.ExecuteReader()
 
-                'Assign values to appropriate variables
-                While oDataReader.Read()
-                    hf_AgencyID.Value = oDataReader.GetValue(0).ToString()
-                    lbl_AgencyName.Text = oDataReader.GetValue(1).ToString()
-                End While
-                'Close the connection
-                oDataReader.Close()
-                oConnection.Close()
+                    'Assign values to appropriate variables
+                    While oDataReader.Read()
+                        hf_AgencyID.Value = oDataReader.GetValue(0).ToString()
+                        lbl_AgencyName.Text = oDataReader.GetValue(1).ToString()
+                    End While
+                    'Close the connection
+                    oDataReader.Close()
+                    oConnection.Close()
+                End Using
                 'Re-direct to login page if the joined values are not what is expected
                 If Len(hf_AgencyID.Value.ToString()) = 0 Then
                     Response.Redirect("~/WebForms/SurveyInfo.aspx")
@@ -349,9 +351,11 @@ Public Class Survey
                 oCommand.CommandType = Data.CommandType.StoredProcedure
                 oCommand.CommandText = "s_PitCountSurvey_Init"
                 oCommand.Parameters.AddWithValue("@ProgramID", Convert.ToInt32(hf_ProgramID.Value))
-                oConnection.Open()
-                oCommand.ExecuteNonQuery()
-                oConnection.Close()
+                Using oConnection
+                    oConnection.Open()
+                    oCommand.ExecuteNonQuery()
+                    oConnection.Close()
+                End Using
                 fv_Survey_Respondent.DataBind()
                 ConfigStepText(1)
             End If
@@ -445,7 +449,6 @@ Public Class Survey
         ElseIf e.NextStepIndex = 4 Then
             Dim tr_TotSpecialPop As HtmlTableRow = CType(fv_SurveyGroupCounts.FindControl("tr_TotSpecialPop"), HtmlTableRow)
             tr_TotSpecialPop.Visible = True
-        ElseIf e.NextStepIndex = 4 Then
             Dim td_AgeOver24Header = CType(fv_SurveyGroupCounts.FindControl("td_AgeOver24Header"), HtmlTableCell)
             td_AgeOver24Header.Visible = True
             Dim td_AgeOver24Cell = CType(fv_SurveyGroupCounts.FindControl("td_AgeOver24Cell"), HtmlTableCell)
@@ -564,7 +567,9 @@ Public Class Survey
             Dim ctl As Control
             For Each ctl In pctl.Controls
                 If TypeOf ctl Is TextBox Then
-                    Session.Item("RowSum") = Convert.ToInt16(Session.Item("RowSum")) + Convert.ToInt16(CType(ctl, TextBox).Text) 'keep adding the table cell values within one group counts row together
+                    Dim iCount As Int16
+                    Int16.TryParse(CType(ctl, TextBox).Text, iCount)
+                    Session.Item("RowSum") = Convert.ToInt16(Session.Item("RowSum")) + iCount 'keep adding the table cell values within one group counts row together
                 ElseIf Not TypeOf (ctl) Is GridView And Not TypeOf (ctl) Is FormView Then
                     If ctl.Controls.Count > 0 Then
                         SumTableRowTextBoxes(ctl)
