@@ -9,8 +9,8 @@ RUN=/tmp/hicpit
 SITE_PORT=${SITE_PORT:-8080}
 mkdir -p "$RUN"
 
-dotnet build 002_HICPIT2/src/HICPIT2.vbproj -v q -nologo
-dotnet build 001_HICPITWebFormscs/src/HICPIT.WebForms_cs.csproj -v q -nologo
+dotnet build HICPIT2/HICPIT2.vbproj -v q -nologo
+dotnet build HICPIT.WebForms_cs/HICPIT.WebForms_cs.csproj -v q -nologo
 dotnet build stubs/SqlServer/SqlServer.csproj -v q -nologo -o "$RUN/sqlserver"
 
 # Ends a server this script started before, and waits until its port is free.
