@@ -19,7 +19,7 @@ Public Class Survey
                 Response.Redirect("~/WebForms/SurveyInfo.aspx")
             ElseIf Session("SiteMode") = "0" Or (Session("SiteMode") = "2" And Request.QueryString.Get("Request") = "B5FA94FA-D82A-4763-9B8B-936EC778094F") Then
                 'For the survey parameters passed by the continue button or by the link in the email, assign them to the correct SPROC parameter
-                Dim dummyGUID As Guid = Guid.NewGuid()
+                Dim dummyGUID As Guid
                 If Guid.TryParse(Request.QueryString.Get("Request"), dummyGUID) = False Or Len(Request.QueryString.Get("Request")) = 0 Then
                     Response.Redirect("~/WebForms/SurveyInfo.aspx")
                 Else
@@ -29,17 +29,16 @@ Public Class Survey
                 'Build connection and command
                 Dim oConnection As New SqlClient.SqlConnection()
                 oConnection.ConnectionString = ConfigurationManager.ConnectionStrings("DataDb").ConnectionString
-                Dim sc1 As New SqlClient.SqlCommand()
-                oConnection.ConnectionString = ConfigurationManager.ConnectionStrings("DataDb").ConnectionString
-                sc1.CommandType = Data.CommandType.StoredProcedure
-                sc1.CommandText = "s_Survey_Init"
-                sc1.Parameters.AddWithValue("@RequestID", sHICRequestORLoginID)
+                Dim oCommand As New SqlClient.SqlCommand()
+                oCommand.CommandType = Data.CommandType.StoredProcedure
+                oCommand.CommandText = "s_Survey_Init"
+                oCommand.Parameters.AddWithValue("@RequestID", sHICRequestORLoginID)
                 'Open connection and execute Command
-                sc1.Connection = oConnection
+                oCommand.Connection = oConnection
                 Using oConnection
-                    sc1.Connection.Open()
+                    oCommand.Connection.Open()
                     Dim oDataReader As SqlClient.SqlDataReader
-                    oDataReader = sc1.ExecuteReader()
+                    oDataReader = oCommand.ExecuteReader()
 
                     'Assign values to appropriate variables
                     While oDataReader.Read()
@@ -51,7 +50,7 @@ Public Class Survey
                     oConnection.Close()
                 End Using
                 'Re-direct to login page if the joined values are not what is expected
-                If Len(hf_AgencyID.Value.ToString()) = 0 Then
+                If Len(hf_AgencyID.Value) = 0 Then
                     Response.Redirect("~/WebForms/SurveyInfo.aspx")
                 End If
             Else
@@ -103,7 +102,7 @@ Public Class Survey
         If (fv_Program.DataItemCount > 0) Then
             If fv_Program.CurrentMode = FormViewMode.ReadOnly Then
                 Dim hf_InventoryGroupID = CType(fv_Program.FindControl("hf_InventoryGroupID"), HiddenField)
-                hf_ProgramTypeID.Value = CType(hf_InventoryGroupID.Value, String)
+                hf_ProgramTypeID.Value = hf_InventoryGroupID.Value
             End If
         End If
     End Sub
@@ -316,7 +315,7 @@ Public Class Survey
     Private Sub wz_Survey_ActiveStepChanged(sender As Object, e As EventArgs) Handles wz_Survey.ActiveStepChanged
         'Check if a validation on click of next has occured and if so reset the wizard step based on the hidden field.
         If IsPreviousClick <> True And Len(lbl_ValidationMsg.Text) > 0 Then
-            wz_Survey.ActiveStepIndex = Convert.ToDouble(hf_ValidationErrorStep.Value)
+            wz_Survey.ActiveStepIndex = Convert.ToInt32(hf_ValidationErrorStep.Value)
             If hf_ValidationErrorStep.Value = 9 Then
                 ConfigStepText(hf_ValidationErrorStep.Value)
             ElseIf hf_ValidationErrorStep.Value = 0 Then
@@ -495,7 +494,6 @@ Public Class Survey
         oConnection.ConnectionString = ConfigurationManager.ConnectionStrings("DataDb").ConnectionString
         Dim oCommand As New SqlClient.SqlCommand()
         Using oConnection
-            oConnection.ConnectionString = ConfigurationManager.ConnectionStrings("DataDb").ConnectionString
             Using oCommand
                 oCommand.Connection = oConnection
                 oCommand.CommandType = Data.CommandType.StoredProcedure
@@ -523,8 +521,8 @@ Public Class Survey
             For Each ctl In pctl.Controls
                 If TypeOf ctl Is HtmlTable Then
                     SumTableRowTextBoxes(ctl)
-                    If CType(ctl, HtmlTable).ID.ToString() Like "tblCnt*" Then
-                        dctTables.Add(New KeyValuePair(Of String, Integer)(CType(ctl, HtmlTable).ID.ToString, Convert.ToInt16(Session.Item("RowSum"))))
+                    If ctl.ID Like "tblCnt*" Then
+                        dctTables.Add(New KeyValuePair(Of String, Integer)(ctl.ID, Convert.ToInt16(Session.Item("RowSum"))))
                     End If
                     Session.Item("RowSum") = "0"
                 ElseIf Not TypeOf (ctl) Is GridView And Not TypeOf (ctl) Is FormView Then
@@ -548,9 +546,9 @@ Public Class Survey
             EndString = "the person total in b1"
         End If
         For Each kvp As KeyValuePair(Of String, Integer) In dctTables 'loop through the saved sums of the table rows
-            If kvp.Value <> TotalStepAmount.ToString Then 'compare to the total and make sure they match
+            If kvp.Value <> TotalStepAmount Then 'compare to the total and make sure they match
                 Dim TableTitle As String = Replace(Replace(kvp.Key, "_", "/"), "tblCnt", "")
-                If kvp.Key = "tblCntRace_Ethnicity" And Convert.ToInt16(kvp.Value) < TotalStepAmount Then
+                If kvp.Key = "tblCntRace_Ethnicity" And kvp.Value < TotalStepAmount Then
                     lbl_ValidationMsg.Text = lbl_ValidationMsg.Text & "The " & TableTitle & " table total is less than the " & EndString & " above. <br/>"
                 ElseIf kvp.Key <> "tblCntRace_Ethnicity" Then
                     If StepIndex Like "[67]" And kvp.Key = "tblCntAge" Then 'Skip age checking on the veterans because there is no age
