@@ -68,7 +68,7 @@ namespace HICPIT.WebForms_cs
             if (!Page.IsPostBack
                 && Request.Params["id"] != null)
             {
-                hf_ProgramID.Value = Request.Params["id"].ToString();
+                hf_ProgramID.Value = Request.Params["id"];
                 // Requires Session["Program_SelectBy"] to be set, or ToString throws; the value
                 // must also match an item in ddl_SelectBy.
                 ddl_SelectBy.SelectedValue = Page.Session["Program_SelectBy"].ToString();
@@ -83,12 +83,12 @@ namespace HICPIT.WebForms_cs
 
         protected void ddl_HICYear_SelectedIndexChanged(object sender, EventArgs e)
         {
-            Page.Session["HIC_Year"] = ddl_HICYear.SelectedValue.ToString();
+            Page.Session["HIC_Year"] = ddl_HICYear.SelectedValue;
             String url; 
             // With no program chosen, the page reopens without an id and the unit tabs stay
             // hidden.
-            if (hf_ProgramID.Value.ToString().Length > 0)
-                url = "~/WebForms/ProgramUnits.aspx?id=" + hf_ProgramID.Value.ToString();
+            if (hf_ProgramID.Value.Length > 0)
+                url = "~/WebForms/ProgramUnits.aspx?id=" + hf_ProgramID.Value;
             else
                 url = "~/WebForms/ProgramUnits.aspx";
 
